@@ -301,7 +301,7 @@ LBL_Exit:
             bVermerkeSindDetails = False
             'Text des Protokolleintrages holen
             sText = GetGanzerTextVonProtokollEintrag(oHistory)
-            If sText.Length = 0 Then Exit Sub
+            If sText.Length = 0 Then GoTo Nächster_Eintrag
 
             'suche den Vermerk nach Details:
             onTemp = InStr(sText.ToLower, "details:")

@@ -237,6 +237,17 @@ Partial Public Class frmHaupt
     End Sub
 
     Private Sub frmHaupt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        ' modHaupt.Main puts the window back this way at the next start. Position and size are
+        ' taken from a normal window only, and a minimized window is not saved as minimized.
+        With g_Konfiguration.optHauptForm
+            If Me.WindowState = FormWindowState.Normal Then
+                .Left = Me.Left
+                .Top = Me.Top
+                .Width = Me.Width
+                .Height = Me.Height
+            End If
+            If Me.WindowState <> FormWindowState.Minimized Then .State = Me.WindowState
+        End With
 
     End Sub
 

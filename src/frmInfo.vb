@@ -179,7 +179,7 @@ Public Class frmInfo
         Me.Cursor = Cursors.WaitCursor
         ' The named group "Version" in this pattern is what the loop below reads back for each
         ' match.
-        oBrowser = New HTTPBrowser(sWebSite, Nothing, "<td id=""version"">(?<Version>.*)</td>", RegexOptions.Compiled Or RegexOptions.IgnoreCase Or RegexOptions.IgnorePatternWhitespace)
+        oBrowser = New HTTPBrowser(sWebSite, Nothing, "<td id=""version"">(?<Version>.*)</td>", RegexOptions.Compiled Or RegexOptions.IgnoreCase)
         oBrowser.Browse()
 
         ' Search runs only after Browse succeeded. A failed download shows the error and skips the
