@@ -380,8 +380,6 @@ LBL_Exit:
             ' An entry with a "details:" marker is always rewritten, even when the subject is
             ' unchanged, so the marker is dropped from the stored text.
             If sTitel <> oHistory.Regarding Or bVermerkeSindDetails Then
-                ' Counted as changed before the write is attempted.
-                m_lAnzahlGeaendert = m_lAnzahlGeaendert + 1
                 Try
                     If modHaupt.g_Registrierung.RegistrierungsModus <> MSReg3Lib.clMSReg3Lib.enmRegistrierungsModus.Vollversion_Lizenziert Then
                         'Protokolleintrag ändern
@@ -389,6 +387,8 @@ LBL_Exit:
                         oHistory.Details = sDetails
                         oHistory.Update()
                     End If
+                    ' Counted as changed only when no error came, else it counts as not changeable.
+                    m_lAnzahlGeaendert = m_lAnzahlGeaendert + 1
                 Catch exp As Exception
                     m_lAnzahlNichtAenderbar = m_lAnzahlNichtAenderbar + 1
                     ' [ENDE] marks where each value ends, so trailing spaces and line breaks stay

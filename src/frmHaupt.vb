@@ -90,8 +90,8 @@ Partial Public Class frmHaupt
                 Exit Sub
 
             ' Wenn "Stop" geklickt wurde
-            EnabaleAll(True)
-            cmdStartStop.Text = "&Start"
+            ' The run still ends its current record, so the controls and the caption are reset only
+            ' where Starten returns, above.
 
             ' Programmablauf stoppen
             m_SplitHistory.Stoppen()

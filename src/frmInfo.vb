@@ -173,6 +173,7 @@ Public Class frmInfo
         Dim oBrowser As HTTPBrowser
         Dim i As Integer
         Dim sVersionHTML As String
+        Dim oVersionHTML As Version = Nothing
 
         ' The wait cursor spans the download and all message boxes. It is reset at the end of the
         ' handler.
@@ -198,7 +199,9 @@ Public Class frmInfo
                     If oBrowser.HasAnError Then
                         MsgBox(oBrowser.ErrorMessage, MsgBoxStyle.Exclamation)
                     Else
-                        If sVersionHTML = Assembly.GetExecutingAssembly.GetName.Version.ToString Then
+                        ' Compared as version numbers, so an older page version, or one with fewer parts, is
+                        ' no update.
+                        If Version.TryParse(sVersionHTML, oVersionHTML) AndAlso oVersionHTML <= Assembly.GetExecutingAssembly.GetName.Version Then
                             MsgBox("Diese Installation ist die aktuellste Version des Programmes.", MsgBoxStyle.Information)
                         Else
                             If MsgBox(String.Format("Auf der Internetseite des Programmes gibt es eine neuere Version '{0}'.", sVersionHTML) & vbCrLf & _

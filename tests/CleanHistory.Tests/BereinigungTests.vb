@@ -78,16 +78,23 @@ Public Class BereinigungTests
         Dim sPfad As String = Datenbank.Schreiben(
             <contact name="Anna"><%= Eintrag("1", "Anruf" & vbCrLf & "Text") %></contact>,
             <contact name="Bernd"><%= Eintrag("2", "Brief" & vbCrLf & "Text") %></contact>)
-        ' The user clicks Stop while the first record is shown.
-        Dim oStop As Action(Of frmHaupt) = Sub(h) AddHandler Benutzer.Feld(Of TextBox)(h, "txbAktuellerDatensatz").TextChanged,
-            Sub(o, e)
-                If CType(o, TextBox).Text = "0. Kontakt: Anna" Then Benutzer.Feld(Of Button)(h, "cmdStartStop").PerformClick()
-            End Sub
+        ' The user clicks Stop while the first record is shown. Until the run has ended, Start and
+        ' Beenden stay out of reach.
+        Dim aoWaehrendDesEndes() As Object = Nothing
+        Dim oStop As Action(Of frmHaupt) = Sub(h)
+                                               AddHandler Benutzer.Feld(Of TextBox)(h, "txbAktuellerDatensatz").TextChanged,
+                                                   Sub(o, e)
+                                                       If CType(o, TextBox).Text = "0. Kontakt: Anna" Then Benutzer.Feld(Of Button)(h, "cmdStartStop").PerformClick()
+                                                   End Sub
+                                               AddHandler Benutzer.Feld(Of TextBox)(h, "txbInfo").TextChanged,
+                                                   Sub(o, e) aoWaehrendDesEndes = {Benutzer.Feld(Of Button)(h, "cmdStartStop").Text, Benutzer.Feld(Of Button)(h, "cmdBeenden").Enabled}
+                                           End Sub
 
         Using oBenutzer As Benutzer = New Benutzer().Anmelden("geheim").Meldung("Yes"), oHaupt As frmHaupt = Starten(sPfad, oStop)
             oBenutzer.Fertig()
             Assert.Equal("Sind Sie sicher, dass Sie den Vorgang abbrechen wollen?", oBenutzer.Meldungen.Single)
             Assert.EndsWith("Der Vorgang wurde abgebrochen.", Protokoll(oHaupt))
+            Assert.Equal({"&Stop", False}, aoWaehrendDesEndes)
             Assert.Equal({"Anruf", "Text"}, Lesen(sPfad, "1"))
             Assert.Equal({"Brief" & vbCrLf & "Text", ""}, Lesen(sPfad, "2"))
             Dim oPanels As StatusBar.StatusBarPanelCollection = Benutzer.Feld(Of StatusBar)(oHaupt, "StatusBar").Panels
@@ -115,7 +122,8 @@ Public Class BereinigungTests
             Dim sProtokoll As String = Protokoll(oHaupt)
             Assert.Contains("FEHLER bei 0. Firma: Muster GmbH" & vbCrLf, sProtokoll)
             Assert.Contains("1. FEHLER! Beim Ändern eines Protokolleintrages ist ein Fehler aufgetreten.", sProtokoll)
-            Assert.Matches("Firmen abgeschlossen\.\r\n.*geänderten Protokolleinträge: 2\r\n.*\r\n.*nicht änderbaren Protokolleinträge: 1", sProtokoll)
+            ' The entry that could not be written counts as not changeable only.
+            Assert.Matches("Firmen abgeschlossen\.\r\n.*geänderten Protokolleinträge: 1\r\n.*\r\n.*nicht änderbaren Protokolleinträge: 1\r\n.*Summe der durchsuchten Protokolleinträge: 2", sProtokoll)
             Assert.EndsWith("Der Vorgang wurde beendet.", sProtokoll)
             Assert.Equal({"Brief", "Text"}, Lesen(sPfad, "3"))
         End Using

@@ -33,6 +33,7 @@ Public Class InfoTests
 
     <Theory>
     <InlineData("<td id=""version"">{0}</td>", "OK", "Diese Installation ist die aktuellste Version des Programmes.")>
+    <InlineData("<td id=""version"">0.9.1</td>", "OK", "Diese Installation ist die aktuellste Version des Programmes.")>
     <InlineData("<TD id=""version"">9.9.9.9</TD>", "No", "Auf der Internetseite des Programmes gibt es eine neuere Version '9.9.9.9'.")>
     <InlineData("<p>Bald mehr</p>", "OK", "Es wurde keine neuere Version gefunden.")>
     <InlineData(Nothing, "OK", "Die Internetseite 'http://www.addon-vendor.example/m_addons_cleanhistory.htm' konnte nicht geladen werden.")>
