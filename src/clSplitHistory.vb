@@ -274,11 +274,9 @@ LBL_Exit:
     Private Sub ScanProtokolliste(ByRef ProtokollListe As HistoryList)
 
         Dim lPosition As Long
-        Dim onTemp As Long
+        Dim lPositionDetails As Long
         Dim lAnzahlZeichen As Long
         Dim oHistory As History
-        Dim lCnt As Long
-        Dim lAnzahlNamen As Long
 
         Dim sText As String
         Dim sTitel As String
@@ -291,8 +289,6 @@ LBL_Exit:
         sDetails = ""
         sTitelOhneEnter = ""
 
-        lAnzahlNamen = ProtokollListe.Count
-        lCnt = 0
         lAnzahlZeichen = 0
 
         For Each oHistory In ProtokollListe
@@ -304,18 +300,18 @@ LBL_Exit:
             If sText.Length = 0 Then GoTo Nächster_Eintrag
 
             'suche den Vermerk nach Details:
-            onTemp = InStr(sText.ToLower, "details:")
-            If onTemp > 0 Then
+            lPositionDetails = InStr(sText.ToLower, "details:")
+            If lPositionDetails > 0 Then
                 'Es wurde ein 'Details:' gefunden, also Text vor dem 'Details:' in den Betreff einfügen
-                sTitel = sText.Substring(0, onTemp - 1).Trim
+                sTitel = sText.Substring(0, lPositionDetails - 1).Trim
                 'nun die Länge in Details
-                lAnzahlZeichen = sText.Length - (onTemp + "details:".Length - 1)
+                lAnzahlZeichen = sText.Length - (lPositionDetails + "details:".Length - 1)
                 If lAnzahlZeichen < 0 Then
                     CopyTextToClipboard(sText)
                     MsgBox("Die Detaillänge (1) des Eintrages ist negativ:" & lAnzahlZeichen.ToString & vbCrLf & "Der ganze Text des Eintrages wurde in die Zwischenablage kopiert." & vbCrLf & "Der Eintrag wird ignoriert.")
                     GoTo Nächster_Eintrag
                 End If
-                sDetails = sText.Substring(onTemp + "details:".Length - 1, lAnzahlZeichen).Trim
+                sDetails = sText.Substring(lPositionDetails + "details:".Length - 1, lAnzahlZeichen).Trim
                 bVermerkeSindDetails = True
             Else
                 'suche den Vermerk nach einem Zeilenvorschub
