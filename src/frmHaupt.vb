@@ -61,7 +61,7 @@ Partial Public Class frmHaupt
             End If
 
             ' Voreinstellungen vornehmen
-            EnabaleAll(False)
+            EnableAll(False)
             ' The caption switches before Starten runs. Starten blocks this handler, and a click
             ' during the run is handled only through the DoEvents calls in the event handlers, so
             ' it then reaches the Stop branch.
@@ -74,7 +74,7 @@ Partial Public Class frmHaupt
             m_SplitHistory.Starten()
 
             ' Re-initialisierung
-            EnabaleAll(True)
+            EnableAll(True)
             ' Reached when Starten returns, whether the run finished or Stoppen ended it.
             cmdStartStop.Text = "&Start"
 
@@ -142,7 +142,7 @@ Partial Public Class frmHaupt
     ''' <summary>
     ''' cmdStartStop is never disabled here, so a running cleanup can always be stopped.
     ''' </summary>
-    Private Sub EnabaleAll(ByVal bWert As Boolean)
+    Private Sub EnableAll(ByVal bWert As Boolean)
 
         grpDatenbank.Enabled = bWert
         cmdAuswahl.Enabled = bWert
@@ -167,7 +167,7 @@ Partial Public Class frmHaupt
 
     End Sub
 
-    Private Sub m_SplitHistory_StatusChanged1(ByVal sStatus As String, ByVal lGesamt As Long, ByVal lGeaendert As Long) _
+    Private Sub m_SplitHistory_StatusChanged(ByVal sStatus As String, ByVal lGesamt As Long, ByVal lGeaendert As Long) _
         Handles m_SplitHistory.StatusChanged
 
         plStatus.Text = sStatus
