@@ -30,48 +30,21 @@ Public Class frmInfo
         CType(Attribute.GetCustomAttribute(oAssembly, _
         GetType(AssemblyCopyrightAttribute)), AssemblyCopyrightAttribute)
 
-        '' Description 
-        Dim oAssemblyDiscription As AssemblyDescriptionAttribute = _
-        CType(Attribute.GetCustomAttribute(oAssembly, _
-        GetType(AssemblyDescriptionAttribute)), AssemblyDescriptionAttribute)
-
         '' Company
         Dim oAssemblyCompany As AssemblyCompanyAttribute = _
         CType(Attribute.GetCustomAttribute(oAssembly, _
         GetType(AssemblyCompanyAttribute)), AssemblyCompanyAttribute)
-
-        '' Trademark
-        Dim oAssemblyTrademark As AssemblyTrademarkAttribute = _
-        CType(Attribute.GetCustomAttribute(oAssembly, _
-        GetType(AssemblyTrademarkAttribute)), AssemblyTrademarkAttribute)
 
         '' ProductName
         Dim oAssemblyProduct As AssemblyProductAttribute = _
         CType(Attribute.GetCustomAttribute(oAssembly, _
         GetType(AssemblyProductAttribute)), AssemblyProductAttribute)
 
-        '' Title
-        Dim oAssemblyTitle As AssemblyTitleAttribute = _
-        CType(Attribute.GetCustomAttribute(oAssembly, _
-        GetType(AssemblyTitleAttribute)), AssemblyTitleAttribute)
-
         '' Assembly GUID
         Dim oAssemblyGuid As System.Runtime.InteropServices.GuidAttribute = _
         CType(Attribute.GetCustomAttribute(oAssembly, _
         GetType(System.Runtime.InteropServices.GuidAttribute)), _
         System.Runtime.InteropServices.GuidAttribute)
-
-        '' Assembly Debuggable
-        Dim oDebuggable As System.Diagnostics.DebuggableAttribute = _
-        CType(Attribute.GetCustomAttribute(oAssembly, _
-        GetType(System.Diagnostics.DebuggableAttribute)), _
-        System.Diagnostics.DebuggableAttribute)
-
-        '' Assembly CLS compliance
-        Dim oCLSCompliant As System.CLSCompliantAttribute = _
-        CType(Attribute.GetCustomAttribute(oAssembly, _
-        GetType(System.CLSCompliantAttribute)), _
-        System.CLSCompliantAttribute)
 
         Me.Text = String.Format("Info über {0} {1}", oAssemblyCompany.Company, oAssemblyProduct.Product)
         lbProdukt.Text = oAssemblyProduct.Product
@@ -169,7 +142,6 @@ Public Class frmInfo
 
     Private Sub cmdSearchForUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearchForUpdates.Click
 
-        Dim sWebSite As String = cWebSite
         Dim oBrowser As HTTPBrowser
         Dim i As Integer
         Dim sVersionHTML As String
@@ -180,7 +152,7 @@ Public Class frmInfo
         Me.Cursor = Cursors.WaitCursor
         ' The named group "Version" in this pattern is what the loop below reads back for each
         ' match.
-        oBrowser = New HTTPBrowser(sWebSite, Nothing, "<td id=""version"">(?<Version>.*)</td>", RegexOptions.Compiled Or RegexOptions.IgnoreCase)
+        oBrowser = New HTTPBrowser(cWebSite, Nothing, "<td id=""version"">(?<Version>.*)</td>", RegexOptions.Compiled Or RegexOptions.IgnoreCase)
         oBrowser.Browse()
 
         ' Search runs only after Browse succeeded. A failed download shows the error and skips the
@@ -207,7 +179,7 @@ Public Class frmInfo
                             If MsgBox(String.Format("Auf der Internetseite des Programmes gibt es eine neuere Version '{0}'.", sVersionHTML) & vbCrLf & _
                                         "Soll die Internetseite für den Download dieser Version im Browser angezeigt werden.", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                                 ' Opens the same product page that was searched for the version.
-                                Process.Start(sWebSite)
+                                Process.Start(cWebSite)
                             End If
                         End If
                     End If
